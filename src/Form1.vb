@@ -79,7 +79,7 @@ Public Class Form1
             For Scanoffset = 0 To Bytes.Length - 1
                 ' DoEvents lets the label and progress bar repaint during the long byte loops.
                 System.Windows.Forms.Application.DoEvents()
-                If Bytes(Scanoffset) = 105 Then
+                If Bytes(Scanoffset) = 105 And Scanoffset < Bytes.Length - 3 Then
                     If Bytes(Scanoffset + 1) = 109 Then
                         If Bytes(Scanoffset + 2) = 97 Then
                             If Bytes(Scanoffset + 3) = 103 Then
@@ -88,7 +88,7 @@ Public Class Form1
                         End If
                     End If
                 End If
-                If Bytes(Scanoffset) = 12 Then
+                If Bytes(Scanoffset) = 12 And Scanoffset < Bytes.Length - 3 Then
                     If Bytes(Scanoffset + 1) = 0 Then
                         If Bytes(Scanoffset + 2) = 105 Then
                             If Bytes(Scanoffset + 3) = 109 Then
@@ -101,7 +101,7 @@ Public Class Form1
                         End If
                     End If
                 End If
-                If Bytes(Scanoffset) = 103 Then
+                If Bytes(Scanoffset) = 103 And Scanoffset < Bytes.Length - 3 Then
                     If Bytes(Scanoffset + 1) = 101 Then
                         If Bytes(Scanoffset + 2) = 0 Then
                             If Bytes(Scanoffset + 3) = 99 Then
@@ -179,7 +179,7 @@ Public Class Form1
                 For Scanoffset = 0 To Bytes.Length - 1
                     System.Windows.Forms.Application.DoEvents()
                     'Auffinden der PNG-Datei und speichern des Bildstarts in Grafic_Offset im Array Grafic_Names wird der Bildformatwert initialisiert
-                    If Bytes(Scanoffset) = 137 Then
+                    If Bytes(Scanoffset) = 137 And Scanoffset < Bytes.Length - 3 Then
                         If Bytes(Scanoffset + 1) = 80 Then
                             If Bytes(Scanoffset + 2) = 78 Then
                                 If Bytes(Scanoffset + 3) = 71 Then
@@ -194,7 +194,7 @@ Public Class Form1
                         End If
                     End If
                     'Ermittlung der Bmp-Bilder
-                    If Bytes(Scanoffset) = 112 Then
+                    If Bytes(Scanoffset) = 112 And Scanoffset < Bytes.Length - 3 Then
                         If Bytes(Scanoffset + 1) = 0 Then
                             If Bytes(Scanoffset + 2) = 66 Then
                                 If Bytes(Scanoffset + 3) = 77 Then
@@ -209,7 +209,7 @@ Public Class Form1
                     End If
 
                     'Ermittlung des EOI-Wertes
-                    If Scanoffset > Start_Counter Then
+                    If Scanoffset > Start_Counter And Scanoffset < Bytes.Length - 3 Then
                         If Bytes(Scanoffset) = 12 Then
                             If Bytes(Scanoffset + 1) = 0 Then
                                 If Bytes(Scanoffset + 2) = 105 Then
@@ -313,7 +313,7 @@ Public Class Form1
                 Folder = FolderBrowserDialog1.SelectedPath
                 For Counter = 0 To (Bar_Files.Items.Count - 1)
                     If Bar_Files.GetSelected(Counter) Then
-                        My.Computer.FileSystem.CopyFile(Bar_Files_Path.Items(Counter), Folder & "\" & Bar_Files.Items(Counter))
+                        My.Computer.FileSystem.CopyFile(Bar_Files_Path.Items(Counter), Folder & "\" & Bar_Files.Items(Counter), True)
                     End If
                     ' With one item the divisor would be zero, so the bar is set to full directly.
                     If Bar_Files.Items.Count > 1 Then

@@ -78,6 +78,12 @@ Public Class Form1Tests
         Using Form = OpenBar(File)
             Assert.Equal({"1.png", "2.png"}, Form.Bar_Files.Items.Cast(Of String)())
         End Using
+        ' A file may end in a byte that starts one of the searched patterns.
+        Dim Last As Byte() = {137, 80, 78, 71, 12}
+        Using Form = OpenBar(WriteBar(NumberingFlag, PngMarker, Last))
+            Assert.Equal({"1.png"}, Form.Bar_Files.Items.Cast(Of String)())
+            Assert.Equal(Last, IO.File.ReadAllBytes(Path.GetTempPath() & "1.png"))
+        End Using
     End Sub
 
     <Fact>
@@ -116,6 +122,10 @@ Public Class Form1Tests
             Form.Bar_Files.SetSelected(0, True)
             Assert.Contains("Sucess", ClickAnswering(Form, Form.Save_Grafic))
             Assert.Equal({Path.Combine(Folder, "1.png")}, Directory.GetFiles(Folder))
+            Assert.Equal(Png1, IO.File.ReadAllBytes(Path.Combine(Folder, "1.png")))
+
+            IO.File.WriteAllBytes(Path.Combine(Folder, "1.png"), {0})
+            Assert.Contains("Sucess", ClickAnswering(Form, Form.Save_Grafic))
             Assert.Equal(Png1, IO.File.ReadAllBytes(Path.Combine(Folder, "1.png")))
         End Using
     End Sub
