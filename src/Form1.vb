@@ -130,7 +130,7 @@ Public Class Form1
                     For Scanoffset = 0 To PictureCount - 1
                         System.Windows.Forms.Application.DoEvents()
                         Offset(Scanoffset) = CStr(Scanoffset + 1)
-                        ProgressBar1.Value = CInt((Scanoffset / (Bytes.Length - 1)) * 100)
+                        ProgressBar1.Value = CInt(((Scanoffset + 1) / PictureCount) * 100)
                     Next Scanoffset
                 Else
                     ' Each record that starts 0, 6, 0 before Start_Counter holds a 16-bit number,
@@ -170,6 +170,7 @@ Public Class Form1
                         End If
                         ProgressBar1.Value = CInt((Scanoffset / (Bytes.Length - 1)) * 100)
                     Next Scanoffset
+                    On Error GoTo 0
                 End If
 
 
@@ -239,8 +240,8 @@ Public Class Form1
                 'Kopieren der Grafik-Bytes
                 For Scanoffset = 0 To PictureCount - 1
                     ' Nothing compares equal to "" here, so slots where no signature was found are
-                    ' skipped.
-                    If Grafic_Names(Scanoffset) <> "" Then
+                    ' skipped, and so are slots whose end lies before their start.
+                    If Grafic_Names(Scanoffset) <> "" And Grafic_End(Scanoffset) >= Grafic_Offset(Scanoffset) Then
 
                         On Error Resume Next
                         ' An upper bound of End - Offset gives End - Offset + 1 bytes, the same
