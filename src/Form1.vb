@@ -8,7 +8,7 @@ Public Class Form1
     ''' Picture numbers as text, one per counted picture. Index i names the i-th picture found in
     ''' scan order.
     ''' </summary>
-    Dim Offset() As String
+    Dim Picture_Numbers() As String
 
     ''' <summary>
     ''' Returns the text after the last ".". Without a dot, Position stays 0 and the whole name
@@ -53,16 +53,16 @@ Public Class Form1
 
     Private Sub Open_Bar_File_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Open_Bar_File.Click
         Dim Scanoffset As Long
-        Dim Grafic_Counter, Grafic_Counter_End, Group_Counter, Offset_Counter As Long
-        Dim Help, Help1, Help2, Group_Size As String
+        Dim Grafic_Counter, Grafic_Counter_End, Group_Counter, Picture_Number_Counter As Long
+        Dim Group_Start, High_Hex, Low_Hex, Group_Size As String
         Dim File As String
         Dim Bytes As Array
-        Dim PNG_Byte() As Byte
+        Dim Picture_Bytes() As Byte
         Dim Grafic_Offset(), Grafic_End() As Integer
         Dim Grafic_Names() As String
         Dim Start_Counter As Integer = -1
         Dim PictureCount As Long = 0
-        Dim IDAT As Boolean = False
+        Dim Number_In_Order As Boolean = False
         OpenFileDialog1.InitialDirectory = "C:\"
         OpenFileDialog1.Filter = "Bar Files (*.bar)|*.bar|All Files (*.*)|*.*"
         OpenFileDialog1.FilterIndex = 1
@@ -105,7 +105,7 @@ Public Class Form1
                     If Bytes(Scanoffset + 1) = 101 Then
                         If Bytes(Scanoffset + 2) = 0 Then
                             If Bytes(Scanoffset + 3) = 99 Then
-                                IDAT = True
+                                Number_In_Order = True
                             End If
                         End If
                     End If
@@ -122,14 +122,14 @@ Public Class Form1
 
                 'Berechnung der Bildnummer aus dem Offset
                 Label1.Text = "Calculating Picture Numbers"
-                ReDim Offset(PictureCount - 1)
+                ReDim Picture_Numbers(PictureCount - 1)
 
                 ' When the flag is set, pictures are numbered 1 to PictureCount in scan order
                 ' instead of being read from the table.
-                If IDAT = True Then
+                If Number_In_Order = True Then
                     For Scanoffset = 0 To PictureCount - 1
                         System.Windows.Forms.Application.DoEvents()
-                        Offset(Scanoffset) = CStr(Scanoffset + 1)
+                        Picture_Numbers(Scanoffset) = CStr(Scanoffset + 1)
                         ProgressBar1.Value = CInt(((Scanoffset + 1) / PictureCount) * 100)
                     Next Scanoffset
                 Else
@@ -148,22 +148,22 @@ Public Class Form1
                                     Group_Size = Convert.ToInt32(Group_Size, 16)
                                     For Group_Counter = 0 To Group_Size
                                         If Hex(Bytes(Scanoffset + 4)).Length = 1 Then
-                                            Help1 = 0 & Hex(Bytes(Scanoffset + 4))
+                                            High_Hex = 0 & Hex(Bytes(Scanoffset + 4))
                                         Else
-                                            Help1 = Hex(Bytes(Scanoffset + 4))
+                                            High_Hex = Hex(Bytes(Scanoffset + 4))
                                         End If
                                         ' The low byte must be padded to two hex digits. Without
                                         ' padding, bytes 0x01 and 0x05 would read as "15" (21)
                                         ' instead of "0105" (261).
                                         If Hex(Bytes(Scanoffset + 3)).Length = 1 Then
-                                            Help2 = 0 & Hex(Bytes(Scanoffset + 3))
+                                            Low_Hex = 0 & Hex(Bytes(Scanoffset + 3))
                                         Else
-                                            Help2 = Hex(Bytes(Scanoffset + 3))
+                                            Low_Hex = Hex(Bytes(Scanoffset + 3))
                                         End If
-                                        Help = Help1 & Help2
-                                        Help = Convert.ToInt32(Help, 16)
-                                        Offset(Offset_Counter) = CDbl(Help) + Group_Counter
-                                        Offset_Counter = Offset_Counter + 1
+                                        Group_Start = High_Hex & Low_Hex
+                                        Group_Start = Convert.ToInt32(Group_Start, 16)
+                                        Picture_Numbers(Picture_Number_Counter) = CDbl(Group_Start) + Group_Counter
+                                        Picture_Number_Counter = Picture_Number_Counter + 1
                                     Next
                                 End If
                             End If
@@ -246,16 +246,16 @@ Public Class Form1
                         On Error Resume Next
                         ' An upper bound of End - Offset gives End - Offset + 1 bytes, the same
                         ' count that is copied next. Offset 100 and end 199 give 100 bytes.
-                        ReDim PNG_Byte(Grafic_End(Scanoffset) - Grafic_Offset(Scanoffset))
-                        Array.Copy(Bytes, Grafic_Offset(Scanoffset), PNG_Byte, 0, Grafic_End(Scanoffset) - Grafic_Offset(Scanoffset) + 1)
+                        ReDim Picture_Bytes(Grafic_End(Scanoffset) - Grafic_Offset(Scanoffset))
+                        Array.Copy(Bytes, Grafic_Offset(Scanoffset), Picture_Bytes, 0, Grafic_End(Scanoffset) - Grafic_Offset(Scanoffset) + 1)
                         ' The picture number plus the extension forms the name. A repeated number
                         ' overwrites the earlier file.
-                        My.Computer.FileSystem.WriteAllBytes(TempPath & Offset(Scanoffset).ToString & "." & Grafic_Names(Scanoffset), PNG_Byte, False)
-                        Bar_Files.Items.Add(Offset(Scanoffset).ToString & "." & Grafic_Names(Scanoffset))
+                        My.Computer.FileSystem.WriteAllBytes(TempPath & Picture_Numbers(Scanoffset).ToString & "." & Grafic_Names(Scanoffset), Picture_Bytes, False)
+                        Bar_Files.Items.Add(Picture_Numbers(Scanoffset).ToString & "." & Grafic_Names(Scanoffset))
                         ' Bar_Files_Path lies outside the form's client area. It holds the full
                         ' temp path at the same index as the name in Bar_Files, so both lists must
                         ' stay in step.
-                        Bar_Files_Path.Items.Add(TempPath & Offset(Scanoffset).ToString & "." & Grafic_Names(Scanoffset))
+                        Bar_Files_Path.Items.Add(TempPath & Picture_Numbers(Scanoffset).ToString & "." & Grafic_Names(Scanoffset))
 
                     End If
                 Next Scanoffset
