@@ -15,12 +15,10 @@ Public Class Form1
     ''' comes back, and an empty name returns Nothing.
     ''' </summary>
     Private Function GetFileExtension(ByVal Filename As String) As String
-        Dim Help As String
         Dim Counter, Position As Integer
 
         For Counter = 1 To Filename.Length
-            Help = Mid(Filename, Counter, 1)
-            If Help = "." Then
+            If Mid(Filename, Counter, 1) = "." Then
                 Position = Counter
             End If
         Next Counter
@@ -35,12 +33,10 @@ Public Class Form1
     ''' Same scan as GetFileExtension but on the last "\", returning the name without its folder.
     ''' </summary>
     Private Function GetFilename(ByVal Filename As String) As String
-        Dim Help As String
         Dim Counter, Position As Integer
 
         For Counter = 1 To Filename.Length
-            Help = Mid(Filename, Counter, 1)
-            If Help = "\" Then
+            If Mid(Filename, Counter, 1) = "\" Then
                 Position = Counter
             End If
         Next Counter
