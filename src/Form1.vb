@@ -111,9 +111,7 @@ Public Class Form1
             Next Scanoffset
 
             If Start_Counter = -1 Then
-                ' 0 & 48 becomes the string "048", which converts to style 48, the exclamation
-                ' icon.
-                MsgBox("No grafic file(s) included in this bar-file.", 0 & 48, "Error")
+                MsgBox("No grafic file(s) included in this bar-file.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "Error")
             Else
 
                 'Berechnung der Bildnummer aus dem Offset
@@ -319,10 +317,10 @@ Public Class Form1
                         ProgressBar1.Value = 100
                     End If
                 Next Counter
-                MsgBox("All files are saved correctly.", 0 & 64, "Sucess")
+                MsgBox("All files are saved correctly.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "Sucess")
             End If
         Else
-            MsgBox("No grafic file(s) are selected.", 0 & 48, "Error")
+            MsgBox("No grafic file(s) are selected.", MsgBoxStyle.OkOnly Or MsgBoxStyle.Exclamation, "Error")
         End If
     End Sub
 
@@ -331,6 +329,6 @@ Public Class Form1
     End Sub
 
     Private Sub About_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles About.Click
-        MsgBox("Bar Image Grabber v0.2 by Sample Author" & vbCr & vbCr & "Thx to Helper One, Helper Two and Helper Three from http://forum.example", 0 & 64, "About")
+        MsgBox("Bar Image Grabber v0.2 by Sample Author" & vbCr & vbCr & "Thx to Helper One, Helper Two and Helper Three from http://forum.example", MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "About")
     End Sub
 End Class
